@@ -101,7 +101,7 @@ Public Class ComskipLog
             End If
             Reader.Close()
         Catch ex As Exception
-            WriteDebugLog("ComskipLog.Validate [" & LogFilename.c & "] " & ex.Message)
+            WriteDebugLog("ComskipLog.Validate [" & LogFilename.FilenameWithPath & "] " & ex.Message)
             Try
                 If Reader IsNot Nothing Then Reader.Close()
             Catch
@@ -152,7 +152,7 @@ Public Class ComskipLog
             Return True
         Catch ex As Exception
             m_Status = CType(ComskipLogCreateStatus.ParseFailed, ComskipLogStatus)
-            WriteDebugLog("ComskipLog.Parse [" & LogFilename.c & "] " & ex.Message)
+            WriteDebugLog("ComskipLog.Parse [" & LogFilename.FilenameWithPath & "] " & ex.Message)
             Try
                 Reader.Close()
             Catch

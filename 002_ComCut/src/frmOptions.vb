@@ -156,9 +156,10 @@ Public Class frmOptions
             Dim Count As Integer
             Dim Search As String = Nothing
             If Me.chkBatchOriginal.Checked Then Search = ".original"
-            ' The path must end in exactly one backslash because getdirlist joins curdir & sFile
-            ' directly. For example, "C:\TV\\" becomes "C:\TV\".
-            Count = getdirlist(Me.txtBatchFolder.Text.TrimEnd("\"c) & "\", ".mpg", True, Search)
+            ' The path must end in exactly one directory separator because getdirlist joins curdir &
+            ' sFile directly. For example, "C:\TV\\" becomes "C:\TV\". The paths are handed on to
+            ' the external programs, so the separator is the platform's own.
+            Count = getdirlist(Me.txtBatchFolder.Text.TrimEnd(IO.Path.DirectorySeparatorChar) & IO.Path.DirectorySeparatorChar, ".mpg", True, Search)
         End If
     End Sub
 
@@ -207,7 +208,7 @@ Public Class frmOptions
                 End If
 
                 If bisDir And bRecursive Then
-                    getdirlist(curdir & sFile & "\", sSearch, bRecursive, sIgnore)
+                    getdirlist(curdir & sFile & IO.Path.DirectorySeparatorChar, sSearch, bRecursive, sIgnore)
                     ' Dir keeps one shared enumeration, and the recursive call above has replaced
                     ' it. Restarting on curdir and stepping forward until sFile comes back resumes
                     ' the outer listing where it left off.

@@ -77,7 +77,7 @@ Public Class frmStatus
     ''' must match the step numbers ComCut raises.
     ''' </summary>
     Private Sub frmStatus_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
-        lblFilename.Text = m_TVShow.Filename.ShortFilename
+        lblFilename.Text = m_TVShow.Filename.Filename
         lblFilename.Font = New Font(lblFilename.Font, FontStyle.Bold)
 
         chklistStatus.Add("Process Comskip Log")
@@ -99,6 +99,8 @@ Public Class frmStatus
     End Sub
 
     Private Sub ComCut_StepStarting(ByVal sender As Object, ByVal e As StepEventArgs) Handles m_ComCut.StepStarting
+        ' Events that the cancelled job still raises after the window was closed are ignored.
+        If m_Aborting Then Exit Sub
         ' Events may arrive from another thread. Invoke runs this handler again on the UI thread
         ' and blocks the caller until it returns.
         If Me.InvokeRequired() = True Then
@@ -113,6 +115,7 @@ Public Class frmStatus
     End Sub
 
     Private Sub ComCut_StepCompleted(ByVal sender As Object, ByVal e As StepEventArgs) Handles m_ComCut.StepCompleted
+        If m_Aborting Then Exit Sub
         If Me.InvokeRequired() = True Then
             Me.Invoke(New EventHandler(Of StepEventArgs)(AddressOf ComCut_StepCompleted), New Object() {sender, e})
         Else
@@ -123,6 +126,7 @@ Public Class frmStatus
     End Sub
 
     Private Sub ComCut_Finished(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m_ComCut.Finished
+        If m_Aborting Then Exit Sub
         If Me.InvokeRequired() = True Then
             Me.Invoke(New EventHandler(AddressOf ComCut_Finished))
         Else

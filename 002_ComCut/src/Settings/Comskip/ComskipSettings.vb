@@ -3,6 +3,16 @@ Imports AppSettings = CT.Utilities.AppSettings
 Imports OptionsSettings = ComCut.Settings.Options.OptionsSettings
 
 Namespace Settings.Comskip
+''' <summary>
+''' Values of RemoveLogFiles, in the item order of cboComLog.
+''' </summary>
+Public Enum YesNoKeepFinal As Byte
+    No
+    Yes
+    KeepFinal
+    DeleteAll
+End Enum
+
 Module ComskipSettings
     Public Property ComskipPath() As String
         Get

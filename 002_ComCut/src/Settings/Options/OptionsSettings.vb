@@ -4,6 +4,15 @@ Namespace Settings.Options
 
 Module OptionsSettings
     ''' <summary>
+    ''' Values of KeepOriginal, in the item order of cboGenOriginal.
+    ''' </summary>
+    Public Enum YesNo As Byte
+        No
+        Yes
+        DeleteOriginal
+    End Enum
+
+    ''' <summary>
     ''' A Nothing default for Point is (0, 0).
     ''' </summary>
     Public Property Location(Optional ByVal DefaultValue As Point = Nothing) As Point
