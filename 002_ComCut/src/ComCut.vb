@@ -313,7 +313,7 @@ Partial Public Class ComCut
                 If KeepOriginal Then
                     MoveFile(FinalTextFilename, FinalTextFilename.GetWithNewExtension("original.txt"))
                     MoveFile(FinalLogFilename, FinalLogFilename.GetWithNewExtension("original.log"))
-                    MoveFile(BackupLogoFilename, BackupLogoFilename.GetWithNewExtension("original.logo.txt"))
+                    MoveFile(BackupLogoFilename, m_TVShow.Filename.GetWithNewExtension("original.logo.txt"))
                 End If
             Case Settings.Comskip.YesNoKeepFinal.Yes
                 If KeepOriginal Then
