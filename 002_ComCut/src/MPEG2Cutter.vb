@@ -64,7 +64,7 @@ Public Class MPEG2Cutter
                         Edl.WriteLine(Break.StartPositionInSeconds(m_TVShow.FrameRate) & " " & Break.EndPositionInSeconds(m_TVShow.FrameRate) & " 0")
                     Next
                 End Using
-                Execute("mencoder", String.Concat(Input, " -edl ", Chr(34), EdlFilename, Chr(34), " -oac copy -ovc copy -of mpeg -o ", Output), AddressOf Cutter_Exited)
+                Execute("mencoder", String.Concat(Input, " -edl ", m_TVShow.OutputFilename.GetWithNewExtension("edl", True), " -oac copy -ovc copy -of mpeg -o ", Output), AddressOf Cutter_Exited)
         End Select
         Return True
     End Function
