@@ -80,8 +80,10 @@ Public Module AppSettings
         Try
             XmlDocument.Load(FilenameWithPath)
         Catch
-            ' file may not exist yet, create an empty document
+            ' file may not exist yet, create an empty document; a file that exists but cannot be
+            ' read is copied to .bak first, so the next save does not lose what it holds
             XmlDocument.LoadXml("<settings></settings>")
+            If IO.File.Exists(FilenameWithPath) Then IO.File.Copy(FilenameWithPath, FilenameWithPath & ".bak", True)
         End Try
     End Sub
 
@@ -145,7 +147,8 @@ Public Module AppSettings
         Try
             xmlNode.InnerText = System.ComponentModel.TypeDescriptor.GetConverter(value.getType).ConvertToString(value)
         Catch ex As Exception
-            ' can't convert fall through
+            ' can't convert: the caller is told, and nothing is saved
+            Throw
         End Try
 
         If m_AutoSave Then Save()
@@ -239,7 +242,7 @@ Public Module AppSettings
             Dim objData() As Byte = FromBase64(xmlNode.InnerText)
             Dim memStream As New IO.MemoryStream(objData)
             Dim gzStream As New IO.Compression.GZipStream(memStream, IO.Compression.CompressionMode.Decompress)
-            Dim gzFormatter As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
+            Dim gzFormatter As New Runtime.Serialization.Formatters.Binary.BinaryFormatter With {.Binder = New SettingTypeBinder(defaultValue.GetType)}
             Dim obj As Object
 
             obj = Convert.ChangeType(gzFormatter.Deserialize(gzStream), defaultValue.GetType)
@@ -313,6 +316,40 @@ Public Module AppSettings
         If base64 Is Nothing Then Throw New ArgumentNullException("base64")
         Return System.Convert.FromBase64String(base64)
     End Function
+
+    ''' <summary>
+    ''' Lets the formatter build only the type of a setting's default value and the types it is
+    ''' made of (its fields, array elements and generic arguments), so that a settings file edited
+    ''' by someone else cannot make it create any other object.
+    ''' </summary>
+    Private Class SettingTypeBinder
+        Inherits Runtime.Serialization.SerializationBinder
+
+        Private m_Types As New Dictionary(Of String, Type)
+
+        Public Sub New(ByVal settingType As Type)
+            AddType(settingType)
+        End Sub
+
+        Private Sub AddType(ByVal settingType As Type)
+            If settingType Is Nothing OrElse m_Types.ContainsKey(settingType.FullName) Then Exit Sub
+            m_Types.Add(settingType.FullName, settingType)
+            AddType(settingType.GetElementType)
+            For Each argument As Type In settingType.GetGenericArguments
+                AddType(argument)
+            Next
+            If settingType.IsSerializable Then
+                For Each field As MemberInfo In Runtime.Serialization.FormatterServices.GetSerializableMembers(settingType)
+                    AddType(DirectCast(field, FieldInfo).FieldType)
+                Next
+            End If
+        End Sub
+
+        Public Overrides Function BindToType(ByVal assemblyName As String, ByVal typeName As String) As Type
+            If m_Types.ContainsKey(typeName) Then Return m_Types(typeName)
+            Throw New Runtime.Serialization.SerializationException("A setting may not hold " & typeName)
+        End Function
+    End Class
 
 #End Region
 

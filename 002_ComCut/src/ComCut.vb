@@ -15,7 +15,7 @@ Partial Public Class ComCut
     End Sub
     Public Event StepCompleted As EventHandler(Of StepEventArgs)
     Protected Overridable Sub OnStepCompleted(ByVal e As ProgressStep)
-        SyncLock m_StepResults
+        SyncLock m_StepLock
             ' The result is stored here for Controller to copy after its wait. Completions can
             ' arrive from process-exit handlers as well as from the controller's own calls.
             m_StepResults = New StepEventArgs(e)
@@ -24,7 +24,7 @@ Partial Public Class ComCut
         RaiseEvent StepCompleted(Me, New StepEventArgs(e))
     End Sub
     Protected Overridable Sub OnStepCompleted(ByVal e As ProgressStep, ByVal ex As Exception)
-        SyncLock m_StepResults
+        SyncLock m_StepLock
             m_StepResults = New StepEventArgs(e, True, ex)
             m_StepCompleted = True
         End SyncLock
@@ -73,6 +73,7 @@ Partial Public Class ComCut
     Private m_Cancelling As Boolean
     Private m_StepCompleted As Boolean
     Private m_StepResults As New StepEventArgs(ProgressStep.None)
+    Private m_StepLock As New Object
     Private m_CutFileCompleted As Boolean
 
     Public Sub New(ByVal Show As TVShow)
@@ -145,7 +146,7 @@ Partial Public Class ComCut
             ' This returns once any handler calls OnStepCompleted, or on cancellation with the
             ' flag still False. In that case e takes whatever m_StepResults holds.
             WaitForStepCompleted()
-            SyncLock m_StepResults
+            SyncLock m_StepLock
                 ' Fields are copied under the lock so the step, flag and exception come from the
                 ' same result.
                 e.Step = m_StepResults.Step
@@ -243,9 +244,11 @@ Partial Public Class ComCut
             Exit Sub
         End If
         Dim Cutter As New MPEG2Cutter With {.TVShow = m_TVShow}
+        ' As in CutFile, the handler is attached before the program starts.
+        AddHandler Cutter.DemuxCompleted, AddressOf Demux_Completed
         Try
-            If Cutter.Demux Then
-                AddHandler Cutter.DemuxCompleted, AddressOf Demux_Completed
+            If Not Cutter.Demux Then
+                Demux_Completed(Me, New ExitCodeEventArgs(-1))
             End If
         Catch ex As Exception
             Cutter = Nothing
@@ -267,9 +270,11 @@ Partial Public Class ComCut
             Exit Sub
         End If
         Dim Cutter As New MPEG2Cutter With {.TVShow = m_TVShow}
+        ' As in CutFile, the handler is attached before the program starts.
+        AddHandler Cutter.RemuxCompleted, AddressOf Remux_Completed
         Try
-            If Cutter.Remux Then
-                AddHandler Cutter.RemuxCompleted, AddressOf Remux_Completed
+            If Not Cutter.Remux Then
+                Remux_Completed(Me, New ExitCodeEventArgs(-1))
             End If
         Catch ex As Exception
             Cutter = Nothing

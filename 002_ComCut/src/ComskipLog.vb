@@ -78,6 +78,7 @@ Public Class ComskipLog
     Private WithEvents m_Timer As System.Timers.Timer
 
     Public Sub Validate()
+        m_Status = Nothing
         If Exists = False Then
             m_Status = ComskipLogStatus.Missing
             Exit Sub
@@ -151,7 +152,7 @@ Public Class ComskipLog
             m_Status = ComskipLogStatus.Parsed
             Return True
         Catch ex As Exception
-            m_Status = CType(ComskipLogCreateStatus.ParseFailed, ComskipLogStatus)
+            m_Status = ComskipLogStatus.Corrupt
             WriteDebugLog("ComskipLog.Parse [" & LogFilename.FilenameWithPath & "] " & ex.Message)
             Try
                 Reader.Close()
@@ -205,7 +206,9 @@ Public Class ComskipLog
         If ComskipProcesses.Length > 0 Then
             Dim Comskip As Process
             For Each Comskip In ComskipProcesses
-                AddHandler Comskip.Exited, AddressOf Comskip_Exited
+                ' Another comskip's exit counts only until ours has started.
+                Comskip.EnableRaisingEvents = True
+                AddHandler Comskip.Exited, Sub(s, e) If Not m_ComskipRanOnce Then Comskip_Exited(s, New ExitCodeEventArgs(-1))
             Next
         Else
             ExecuteComskip()

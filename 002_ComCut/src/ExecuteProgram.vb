@@ -63,16 +63,22 @@ Public Class ExecuteProgram
             .Enabled = True
         End With
 
-        ExternalProcess.PriorityClass = ProcessPriorityClass.Idle
-        ExternalProcess.PriorityBoostEnabled = False
+        Try
+            ExternalProcess.PriorityClass = ProcessPriorityClass.Idle
+            ExternalProcess.PriorityBoostEnabled = False
+        Catch ex As Exception
+            ' The program has already ended; its exit is reported as usual.
+        End Try
 
     End Sub
 
     Private Sub Process_Exited(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExternalProcess.Exited
 
         ' Both Exited and the poll reach here; the flag keeps exit handling to one run.
-        If m_ProcessExited = True Then Exit Sub
-        m_ProcessExited = True
+        SyncLock Me
+            If m_ProcessExited = True Then Exit Sub
+            m_ProcessExited = True
+        End SyncLock
 
         If m_CheckTimer IsNot Nothing Then
             m_CheckTimer.Stop()
@@ -84,7 +90,7 @@ Public Class ExecuteProgram
         Catch
         End Try
 
-        OnProcessExited(ExternalProcess.ExitCode)
+        OnProcessExited(ExitCode)
         ExternalProcess.Dispose()
 
     End Sub

@@ -117,7 +117,7 @@ Public Class Filename
         Return True
     End Function
 
-    Public Function ToString() As String
+    Public Overrides Function ToString() As String
         Return Me.FilenameWithPath
     End Function
     Public Shared Narrowing Operator CType(ByVal Filename As Filename) As String

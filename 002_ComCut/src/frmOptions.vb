@@ -121,7 +121,7 @@ Public Class frmOptions
         Options.OptionsSettings.DebugEnabled = chkGenDebug.Checked
         Options.OptionsSettings.ShowProgressBar = Not chkGenProgress.Checked
         ' Rates are stored times 100, so 2997 means 29.97 fps and 5000 means 50 fps.
-        Options.OptionsSettings.DefaultFrameRate = If(rdoGenRate30.Checked, 2997, If(rdoGenRate25.Checked, 2500, CUInt(mtxtGenRateCustom.Text)))
+        Options.OptionsSettings.DefaultFrameRate = If(rdoGenRate30.Checked, 2997, If(rdoGenRate25.Checked, 2500, CUInt(Val(mtxtGenRateCustom.Text))))
 
         'Comskip Page
         Comskip.ComskipSettings.ComskipPath = txtComskip.Text
@@ -147,6 +147,7 @@ Public Class frmOptions
             BatchMode.BatchModeSettings.Folder = FolderDialog.SelectedPath
             Me.txtBatchFolder.Text = BatchMode.BatchModeSettings.Folder
         End If
+        FolderDialog.Dispose()
     End Sub
 
     Private Sub btnBatchSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBatchSearch.Click
@@ -255,6 +256,7 @@ Public Class frmOptions
             Dim frmStatusInstance As New frmStatus(CurType)
             frmStatusInstance.DisableWaitForComskip = True
             DialogStatus = frmStatusInstance.ShowDialog
+            frmStatusInstance.Dispose()
 
             ' DialogResult.None (0) and OK (1) continue the batch. Cancel, Abort and every higher
             ' result stop it.

@@ -48,6 +48,12 @@ Public Class JobTests
             Assert.Equal(1, Options.cboMPEG2Cut.SelectedIndex)
             Assert.True(Options.chkMPEG2Remux.Checked)
             Assert.Equal("/usr/bin/comskip", Options.txtComskip.Text)
+
+            ' An empty custom rate keeps the stored one, and saving goes on as before.
+            Options.mtxtGenRateCustom.Text = ""
+            ClickNode(Options, Options.tvOptions.Nodes("nodeAbout"))
+            Assert.True(AppSettings.AutoSave)
+            Assert.Equal(5000UI, Global.ComCut.Settings.Options.OptionsSettings.DefaultFrameRate)
             Options.Close()
         End Using
     End Sub

@@ -12,6 +12,10 @@ Public Class RuleTests
 
     <Fact>
     Public Sub TypedSettingsAreSavedAndFallBackToTheirDefault()
+        ' A settings file that cannot be read is kept before the first save writes over it.
+        File.Delete(AppSettings.FilenameWithPath & ".bak")
+        File.WriteAllText(AppSettings.FilenameWithPath, "<settings><Test>")
+        AppSettings.Load()
         AppSettings.SaveSetting("Test/Group/Number", 42)
         AppSettings.SaveSetting("Test/Group/Text", "not a number")
         AppSettings.Load()
@@ -20,6 +24,7 @@ Public Class RuleTests
         Assert.Equal(7, AppSettings.GetSetting(Of Integer)("Test/Group/Text", 7))
         Assert.Equal(7, AppSettings.GetSetting(Of Integer)("Test/Group/Missing", 7))
         Assert.Equal("not a number", AppSettings.GetSetting("Test/Group/Text"))
+        Assert.Equal("<settings><Test>", File.ReadAllText(AppSettings.FilenameWithPath & ".bak"))
     End Sub
 
     <Fact>
@@ -27,12 +32,25 @@ Public Class RuleTests
         Dim Names As New List(Of String) From {"first", "second"}
         Assert.True(AppSettings.SaveSerializedSetting("Test/Names", Names))
         AppSettings.SaveSetting("Test/Broken", "bm90IGd6aXA=")
+        Assert.True(AppSettings.SaveSerializedSetting("Test/Other", New OtherSetting))
         AppSettings.Load()
 
         Assert.Equal(Names, AppSettings.GetSerializedSetting(Of List(Of String))("Test/Names"))
         Assert.Empty(AppSettings.GetSerializedSetting(Of List(Of String))("Test/Broken"))
         Assert.Equal("default", AppSettings.GetSerializedSettingAs("Test/Missing", "default"))
+        ' A setting of another type is not even built.
+        Assert.Empty(AppSettings.GetSerializedSetting(Of List(Of String))("Test/Other"))
+        Assert.False(OtherSetting.Built)
     End Sub
+
+    <Serializable>
+    Private Class OtherSetting
+        Public Shared Built As Boolean
+        <Runtime.Serialization.OnDeserialized>
+        Private Sub Deserialized(ByVal context As Runtime.Serialization.StreamingContext)
+            Built = True
+        End Sub
+    End Class
 
     <Fact>
     Public Sub SettingsOutsideTheirRangeAreNotUsed()
@@ -63,9 +81,13 @@ Public Class RuleTests
     <InlineData("Placeholder|", Global.ComCut.ComskipLog.ComskipLogStatus.Placeholder)>
     Public Sub LogStatusFollowsItsContents(ByVal Contents As String, ByVal Expected As Global.ComCut.ComskipLog.ComskipLogStatus)
         Dim Folder As String = NewShowFolder()
+        ' As after a comskip run: the status was read while the log was missing.
+        Dim Log As Global.ComCut.ComskipLog = NewLog(Folder)
+        Assert.Equal(Global.ComCut.ComskipLog.ComskipLogStatus.Missing, Log.Status)
         If Contents IsNot Nothing Then File.WriteAllText(Path.Combine(Folder, "rec.txt"), Contents.Replace("|", vbLf))
+        Log.Validate()
 
-        Assert.Equal(Expected, NewLog(Folder).Status)
+        Assert.Equal(Expected, Log.Status)
     End Sub
 
     <Fact>
@@ -75,6 +97,7 @@ Public Class RuleTests
             "100" & vbTab & "500", "2000" & vbTab & "2100" & vbTab & "1", "3000" & vbTab & "3600", ""))
         Dim Log As Global.ComCut.ComskipLog = NewLog(Folder)
 
+        Assert.Equal(Path.Combine(Folder, "rec.txt"), String.Format("{0}", Log.LogFilename))
         Assert.True(Log.Parse())
 
         Assert.Equal(Global.ComCut.ComskipLog.ComskipLogStatus.Parsed, Log.Status)
