@@ -291,13 +291,13 @@ Partial Public Class ComCut
     End Sub
 
     Private Sub Cleanup()
-        Dim WasError As Boolean = False
+        Dim Succeeded As Boolean = False
 
         ' Or rather than OrElse makes CleanupComskipLogs run whatever ReplaceOriginalFile returns.
-        WasError = WasError Or ReplaceOriginalFile()
-        WasError = WasError Or CleanupComskipLogs()
+        Succeeded = Succeeded Or ReplaceOriginalFile()
+        Succeeded = Succeeded Or CleanupComskipLogs()
 
-        If WasError Then
+        If Succeeded Then
             OnStepCompleted(ProgressStep.Cleanup)
         Else
             OnStepCompleted(ProgressStep.Cleanup, New Exception("Error cleaning up files"))

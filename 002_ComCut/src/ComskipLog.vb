@@ -27,7 +27,7 @@ Public Class ComskipLog
         ParseFailed
     End Enum
 
-    Private m_Filename As Filename
+    Private m_LogFilename As Filename
     Public Event ComskipExited As EventHandler(Of ExitCodeEventArgs)
     Protected Overridable Sub OnComskipExited(ByVal ExitCode As Integer)
         m_ComskipExited = True
@@ -38,10 +38,10 @@ Public Class ComskipLog
 
     Public Property LogFilename() As Filename
         Get
-            Return m_Filename
+            Return m_LogFilename
         End Get
         Set(ByVal Value As Filename)
-            m_Filename = Value
+            m_LogFilename = Value
         End Set
     End Property
 

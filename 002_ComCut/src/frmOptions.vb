@@ -4,13 +4,13 @@ Public Class frmOptions
     Dim Version As New GetVersion
 
     Private Sub frmOptions_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        SaveINISettings()
+        SaveSettings()
     End Sub
 
     Private Sub frmOptions_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         tvOptions.ExpandAll()
         Me.Icon = My.Resources.comcut
-        LoadINISettings()
+        LoadSettings()
         lblAboutVersion.Text = "v" & Version.Major & "." & Version.Minor & " build " & Version.Build & vbCrLf & "by Jane Doe"
         ChangeOptionsPanel("nodeAbout")
         ' The custom rate box is enabled only while the custom button is checked.
@@ -22,7 +22,7 @@ Public Class frmOptions
         ' another Action. Only user selections switch the panel and save.
         If e.Action = TreeViewAction.ByKeyboard Or e.Action = TreeViewAction.ByMouse Then
             ChangeOptionsPanel(e.Node.Name)
-            SaveINISettings()
+            SaveSettings()
         End If
     End Sub
 
@@ -56,7 +56,7 @@ Public Class frmOptions
         End Select
     End Sub
 
-    Private Sub LoadINISettings()
+    Private Sub LoadSettings()
         ' The default is centred on the primary working area. A 1920-wide area and a 600-wide form
         ' give X = 660.
         Me.Location = Options.OptionsSettings.Location(New Point(CInt((Screen.PrimaryScreen.WorkingArea.Width - Me.Size.Width) / 2), CInt((Screen.PrimaryScreen.WorkingArea.Height - Me.Size.Height) / 2)))
@@ -105,7 +105,7 @@ Public Class frmOptions
 
     End Sub
 
-    Private Sub SaveINISettings()
+    Private Sub SaveSettings()
 
         ' AutoSave stays off while the properties below are assigned. It is turned back on only
         ' after the explicit Save.
@@ -244,16 +244,16 @@ Public Class frmOptions
         Dim I As Integer
 
         For I = 0 To Me.lstBatchFiles.Items.Count - 1
-            Dim CurType As New TVShow
+            Dim CurrentShow As New TVShow
             Dim DialogStatus As DialogResult
 
-            CurType = CType(Me.lstBatchFiles.Items.Item(I), TVShow)
-            CurType.OutputFilename.FilenameWithPath = CurType.Filename.FilenameWithPath
-            CurType.OutputFilename.FilenameWithPath = CurType.OutputFilename.GetWithNewExtension("comskip.mpg")
+            CurrentShow = CType(Me.lstBatchFiles.Items.Item(I), TVShow)
+            CurrentShow.OutputFilename.FilenameWithPath = CurrentShow.Filename.FilenameWithPath
+            CurrentShow.OutputFilename.FilenameWithPath = CurrentShow.OutputFilename.GetWithNewExtension("comskip.mpg")
 
             Me.lstBatchFiles.SelectedIndex = I
 
-            Dim frmStatusInstance As New frmStatus(CurType)
+            Dim frmStatusInstance As New frmStatus(CurrentShow)
             frmStatusInstance.DisableWaitForComskip = True
             DialogStatus = frmStatusInstance.ShowDialog
             frmStatusInstance.Dispose()

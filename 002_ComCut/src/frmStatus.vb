@@ -73,10 +73,10 @@ Public Class frmStatus
     End Sub
 
     ''' <summary>
-    ''' Despite its name, this handles Shown. e.Step indexes this list, so the order of these items
-    ''' must match the step numbers ComCut raises.
+    ''' e.Step indexes this list, so the order of these items must match the step numbers ComCut
+    ''' raises.
     ''' </summary>
-    Private Sub frmStatus_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub frmStatus_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
         lblFilename.Text = m_TVShow.Filename.Filename
         lblFilename.Font = New Font(lblFilename.Font, FontStyle.Bold)
 
