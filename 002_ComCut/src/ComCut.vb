@@ -74,7 +74,6 @@ Partial Public Class ComCut
     Private m_StepCompleted As Boolean
     Private m_StepResults As New StepEventArgs(ProgressStep.None)
     Private m_StepLock As New Object
-    Private m_CutFileCompleted As Boolean
 
     Public Sub New(ByVal Show As TVShow)
         m_TVShows = New TVShow() {Show}
@@ -220,10 +219,8 @@ Partial Public Class ComCut
                 ' A False return is reported through the same path as a process failure, with exit
                 ' code -1.
                 CutterExited(Me, New ExitCodeEventArgs(-1))
-                Cutter = Nothing
             End If
         Catch ex As Exception
-            Cutter = Nothing
             OnStepCompleted(ProgressStep.CutFile, ex)
         End Try
     End Sub
@@ -251,7 +248,6 @@ Partial Public Class ComCut
                 Demux_Completed(Me, New ExitCodeEventArgs(-1))
             End If
         Catch ex As Exception
-            Cutter = Nothing
             OnStepCompleted(ProgressStep.Demux, ex)
         End Try
     End Sub
@@ -277,7 +273,6 @@ Partial Public Class ComCut
                 Remux_Completed(Me, New ExitCodeEventArgs(-1))
             End If
         Catch ex As Exception
-            Cutter = Nothing
             OnStepCompleted(ProgressStep.Remux, ex)
         End Try
     End Sub
@@ -403,7 +398,7 @@ Partial Public Class ComCut
         Return Moved
     End Function
 
-    Private Function DeleteFile(ByVal Filename As String)
+    Private Function DeleteFile(ByVal Filename As String) As Boolean
         ' A missing file returns False at once. Otherwise deletion is retried like MoveFile, up to
         ' six attempts at 250 ms intervals.
         If Not IO.File.Exists(Filename) Then Return False

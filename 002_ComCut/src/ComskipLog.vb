@@ -95,7 +95,7 @@ Public Class ComskipLog
                 End If
                 ' Valid needs a first line with 3+ fields, a second starting "----" and a third of
                 ' two tab-separated numbers; a short or missing line throws and counts as Corrupt.
-                Dim Parameters() As String = Regex.Replace(FirstLine, "\ {2,}", " ").Split(CChar(" "))
+                Dim Parameters() As String = Regex.Replace(FirstLine, "\ {2,}", " ").Split(" "c)
                 If Parameters.Length >= 3 AndAlso Reader.ReadLine.Substring(0, 4) = "----" AndAlso Regex.Match(Reader.ReadLine, "^\d+\t\d+").Success Then
                     m_Status = ComskipLogStatus.Valid
                 End If
@@ -127,7 +127,7 @@ Public Class ComskipLog
             If Status = ComskipLogStatus.Valid Then
                 Line = Reader.ReadLine
                 Dim Parameters() As String = Regex.Replace(Line, "\ {2,}", " ").Split(" "c)
-                If Parameters.Length >= 3 AndAlso Parameters.Length >= 4 Then
+                If Parameters.Length >= 4 Then
                     ' Field 3 is the frame count, used only if positive; field 6 sets the rate
                     ' only with exactly 7 fields and a positive value, else the default. Values
                     ' 54000 and 30 give 54000 frames at 30.
@@ -143,7 +143,7 @@ Public Class ComskipLog
                 ' Non-matching lines are skipped; a break line with more than two tab fields is
                 ' ignored.
                 If Not Line Is Nothing AndAlso Regex.IsMatch(Line, "^\d+\t\d+") Then
-                    Dim Commercial() As String = Line.Split(Convert.ToChar(9))
+                    Dim Commercial() As String = Line.Split(ControlChars.Tab)
                     If Commercial.Length = 2 Then m_TVShow.AddCommercialBreak(CInt(Commercial(0)), CInt(Commercial(1)))
                 End If
             Loop Until Reader.EndOfStream
@@ -222,7 +222,6 @@ Public Class ComskipLog
                 If ComskipProcesses.Length = 0 Then
                     OnComskipExited(-1)
                 End If
-                ComskipProcesses = Nothing
             End If
             If m_ComskipExited = True Then
                 Dim Timer As System.Timers.Timer = TryCast(sender, System.Timers.Timer)

@@ -101,7 +101,6 @@ Public Class ExecuteProgram
         If ProcessesByName.Length = 0 Then
             m_CheckTimer.Stop()
             Process_Exited(Me, New EventArgs)
-            Exit Sub
         End If
     End Sub
 

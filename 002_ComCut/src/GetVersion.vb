@@ -40,7 +40,6 @@ Public Class GetVersion
         Me.m_Build = OurVersion.FileBuildPart
         ' FilePrivatePart is the fourth number of the file version.
         Me.m_Revision = OurVersion.FilePrivatePart
-        OurVersion = Nothing
     End Sub
 
 End Class

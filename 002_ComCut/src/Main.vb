@@ -7,8 +7,6 @@ Imports System.IO
 #End Region
 
 Module Main
-    Public _DebugLog As String = Application.StartupPath() & "\ComCut.error.log"
-
     <STAThread()> _
     Public Sub Main(ByVal cmdArgs() As String)
         Application.EnableVisualStyles()
@@ -30,7 +28,7 @@ Module Main
 
         ' Only one or two arguments start a cut. Any other count leaves the status at 0 and opens
         ' the options window.
-        If ((cmdArgs.Length() > 0) And (cmdArgs.Length <= 2)) Then
+        If cmdArgs.Length > 0 And cmdArgs.Length <= 2 Then
             Try
                 If File.Exists(cmdArgs(0)) Then
                     currentShow.Filename.FilenameWithPath = cmdArgs(0)
@@ -43,10 +41,7 @@ Module Main
                         ' With no output argument, the output goes next to the input with the
                         ' extension "comskip.mpg".
                         currentShow.OutputFilename.FilenameWithPath = currentShow.Filename.GetWithNewExtension("comskip.mpg")
-                        startStatus = 1
                     End If
-
-                    GoTo ShowDialog
                 Else
                     startStatus = 3
                 End If
@@ -57,22 +52,17 @@ Module Main
             End Try
         End If
 
-ShowDialog:
         Select Case startStatus
             Case 0
                 Dim frmOptions As frmOptions = New frmOptions()
 
                 Application.Run(frmOptions)
             Case 1, 2
-                Dim frmStatus As frmStatus = Nothing
-                Dim showLog As ComskipLog = Nothing
-
-                showLog = New ComskipLog With {.TVShow = currentShow}
+                Dim showLog As New ComskipLog With {.TVShow = currentShow}
 
                 ' A placeholder log shows no window, but the exit code stays 1 or 2.
-                If ((showLog.Status = ComskipLog.ComskipLogStatus.Placeholder)) Then
-                Else
-                    frmStatus = New frmStatus(currentShow)
+                If showLog.Status <> ComskipLog.ComskipLogStatus.Placeholder Then
+                    Dim frmStatus As New frmStatus(currentShow)
                     Application.Run(frmStatus)
                 End If
         End Select

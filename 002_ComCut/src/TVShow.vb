@@ -96,7 +96,6 @@ Public Class TVShow
         Dim StartFrame As Integer
         Dim EndFrame As Integer
         Dim PreviousEnd As Integer
-        Dim PreviousStart As Integer
         For Each c In Me.CommercialBreaks
             EndFrame = c.StartFrame
             StartFrame = c.EndFrame
@@ -106,7 +105,6 @@ Public Class TVShow
                 Me.AddShowSegment(PreviousEnd, EndFrame)
             End If
             PreviousEnd = StartFrame
-            PreviousStart = EndFrame
         Next
 
         ' With no frame count, the end of the last break becomes the total, so no trailing segment

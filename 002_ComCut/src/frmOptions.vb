@@ -65,12 +65,12 @@ Public Class frmOptions
         txtBatchFolder.Text = BatchMode.BatchModeSettings.Folder
         chkBatchOriginal.Checked = BatchMode.BatchModeSettings.IgnoreDotOriginalFiles
 
-        'Genearl 
+        'General
         chkGenMPEG2.Checked = Options.OptionsSettings.UseMPEG2Cutting
         chkGenTranscode.Checked = Options.OptionsSettings.UseTranscoding
         ' SelectedIndex is the stored number itself, so the item order in the designer must match
         ' the stored values. The same applies to the other combo boxes.
-        cboGenOriginal.SelectedIndex = CInt(Options.OptionsSettings.KeepOriginal)
+        cboGenOriginal.SelectedIndex = Options.OptionsSettings.KeepOriginal
         chkGenDebug.Checked = Options.OptionsSettings.DebugEnabled
         chkGenProgress.Checked = Not Options.OptionsSettings.ShowProgressBar
 
@@ -93,8 +93,8 @@ Public Class frmOptions
 
         'Comskip Page
         chkComRun.Checked = Comskip.ComskipSettings.RunComskip
-        cboComOpt.SelectedIndex = CInt(Comskip.ComskipSettings.RunComskipIf)
-        cboComLog.SelectedIndex = CInt(Comskip.ComskipSettings.RemoveLogFiles)
+        cboComOpt.SelectedIndex = Comskip.ComskipSettings.RunComskipIf
+        cboComLog.SelectedIndex = Comskip.ComskipSettings.RemoveLogFiles
         txtComskip.Text = Comskip.ComskipSettings.ComskipPath
 
         'MPEG2 Settings
@@ -154,13 +154,12 @@ Public Class frmOptions
         If Me.txtBatchFolder.Text IsNot String.Empty AndAlso IO.Directory.Exists(Me.txtBatchFolder.Text) Then
             Me.lstBatchFiles.Items.Clear()
 
-            Dim Count As Integer
             Dim Search As String = Nothing
             If Me.chkBatchOriginal.Checked Then Search = ".original"
             ' The path must end in exactly one directory separator because getdirlist joins curdir &
             ' sFile directly. For example, "C:\TV\\" becomes "C:\TV\". The paths are handed on to
             ' the external programs, so the separator is the platform's own.
-            Count = getdirlist(Me.txtBatchFolder.Text.TrimEnd(IO.Path.DirectorySeparatorChar) & IO.Path.DirectorySeparatorChar, ".mpg", True, Search)
+            getdirlist(Me.txtBatchFolder.Text.TrimEnd(IO.Path.DirectorySeparatorChar) & IO.Path.DirectorySeparatorChar, ".mpg", True, Search)
         End If
     End Sub
 
@@ -177,7 +176,6 @@ Public Class frmOptions
         ' With vbDirectory, Dir returns folders as well as files, including "." and "..". Those
         ' two are skipped below so the walk does not loop on itself.
         sFile = Dir(curdir, vbDirectory)
-        bisDir = True
 
         While sFile <> ""
             If sFile = "." Or sFile = ".." Then
@@ -244,10 +242,9 @@ Public Class frmOptions
         Dim I As Integer
 
         For I = 0 To Me.lstBatchFiles.Items.Count - 1
-            Dim CurrentShow As New TVShow
+            Dim CurrentShow As TVShow = CType(Me.lstBatchFiles.Items.Item(I), TVShow)
             Dim DialogStatus As DialogResult
 
-            CurrentShow = CType(Me.lstBatchFiles.Items.Item(I), TVShow)
             CurrentShow.OutputFilename.FilenameWithPath = CurrentShow.Filename.FilenameWithPath
             CurrentShow.OutputFilename.FilenameWithPath = CurrentShow.OutputFilename.GetWithNewExtension("comskip.mpg")
 
@@ -283,7 +280,6 @@ Public Class frmOptions
     Private Sub tvOptions_BeforeCollapse(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs) Handles tvOptions.BeforeCollapse
         ' Collapsing is refused so the tree stays as fully expanded as ExpandAll left it.
         e.Cancel = True
-        Exit Sub
     End Sub
 
     Private Sub btn3rdParty_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn3rdParty.Click

@@ -13,14 +13,10 @@ Public Class frmStatus
 #Region "Member Variables"
 
     Private m_TVShow As New TVShow
-    Private m_LogFound As Boolean = False
-    Private m_LogValid As Boolean = False
     Private m_Aborting As Boolean = False
     Private m_DisableWaitForComskip As Boolean = True
 
     Private WithEvents m_ComCut As ComCut
-
-    Private _DebugLog As String = Application.StartupPath() & "\ComCut.error.log"
 
 #End Region
 

@@ -34,7 +34,6 @@ Module ComskipSettings
             ' A path that does not exist is ignored, and the previously saved value stays.
             If File.Exists(value) Then
                 AppSettings.SaveSetting("Comskip/Path", value)
-            Else
             End If
         End Set
     End Property
