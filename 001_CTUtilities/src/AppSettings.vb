@@ -57,7 +57,7 @@ Public Module AppSettings
     End Property
 
     ''' <summary>
-    ''' Gets or sets a value whether or not XML data will automattically be saved to file 
+    ''' Gets or sets a value whether or not XML data will automatically be saved to file 
     ''' whenever a setting is saved.
     ''' </summary>
     Public Property AutoSave() As Boolean
@@ -144,12 +144,8 @@ Public Module AppSettings
     ''' Saves the user setting specified.
     ''' </summary>
     Public Sub SaveSetting(ByVal xmlNode As XmlNode, ByVal value As Object)
-        Try
-            xmlNode.InnerText = System.ComponentModel.TypeDescriptor.GetConverter(value.getType).ConvertToString(value)
-        Catch ex As Exception
-            ' can't convert: the caller is told, and nothing is saved
-            Throw
-        End Try
+        ' a value that can't be converted throws, and nothing is saved
+        xmlNode.InnerText = System.ComponentModel.TypeDescriptor.GetConverter(value.GetType).ConvertToString(value)
 
         If m_AutoSave Then Save()
     End Sub
@@ -175,7 +171,7 @@ Public Module AppSettings
         Dim keys() As String = xPath.Split(New Char() {"/"c})
 
         Dim xNode As XmlNode = Nothing  ' node being worked with
-        Dim xParentNode As XmlNode = XmlDocument.SelectSingleNode("settings") ' last known parent fnode
+        Dim xParentNode As XmlNode = XmlDocument.SelectSingleNode("settings") ' last known parent node
         Dim xPathSoFar As String = xParentNode.Name ' track the xPath as we drill down through the structure
 
         ' Select/create a node for each key specified
@@ -249,7 +245,7 @@ Public Module AppSettings
             gzStream.Close()
             gzStream.Dispose()
 
-            Return CType(obj, Object)
+            Return obj
         Catch ex As Exception
             Return defaultValue
         End Try
